@@ -254,7 +254,7 @@ Public Class Form1
         GlobalChatSetting.Show()
     End Sub
 
-    Private Sub mnuDing_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuDing_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDing.Click
         dingDisplay = Not dingDisplay
     End Sub
 
@@ -957,14 +957,14 @@ Public Class Form1
 
             lastButton = buttons
 
-            ' The game panel and the ding image are drawn only in mode 2 with ding display on.
-            ' Mode 3 shows the confirm screen, and any other case shows the splash.
-            If currentDisplay = 2 And dingDisplay = True Then
+            ' Mode 2 draws the game panel, and the ding image when ding display is on. Mode 3
+            ' shows the confirm screen, and any other case shows the splash.
+            If currentDisplay = 2 Then
                 thisLevel = scanner.Hero.RealSecurityLevel.ToString
                 ' A ding is shown only when the level rises by exactly one since the last reading.
                 ' lastLevel > 0 skips the first reading after startup. A jump of two or more
                 ' levels just updates lastLevel.
-                If thisLevel = lastLevel + 1 And lastLevel > 0 Then
+                If thisLevel = lastLevel + 1 And lastLevel > 0 And dingDisplay Then
                     sendDingToLCD()
                     dingCounter = dingCounter + 1
                 Else
