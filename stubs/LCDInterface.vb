@@ -27,7 +27,9 @@ Namespace lgLcdClassLibrary
                 Dim dark As Boolean = System.Runtime.CompilerServices.Unsafe.Add(firstPixel, i) >= 128
                 frame.SetPixel(i Mod 160, i \ 160, If(dark, Color.Black, Color.White))
             Next
+            Dim shown As Image = picture.Image
             picture.Image = frame
+            If shown IsNot Nothing Then shown.Dispose()
         End Sub
 
         ' Hands over the buttons clicked since the last read, else 0.

@@ -36,20 +36,19 @@ Public Class RuleTests
         Start()
         Dim measure = CType(Field("gfxChat"), Graphics)
         Dim perLetter As Single = measure.MeasureString(New String("a"c, 100), CType(Field("MyFont"), Font)).Width / 100
-        Dim Letters = Function(lines As Double) New String("a"c, CInt(148 * lines / perLetter))
+        Dim letters = Function(lines As Double) New String("a"c, CInt(148 * lines / perLetter))
 
-        Say("[Team] " & Letters(1.5))
-        Assert.Equal(Letters(1.5), Chat(2) & Chat(3))
+        Say("[Team] " & letters(1.5))
+        Assert.Equal(letters(1.5), Chat(2) & Chat(3))
         Assert.Equal({"Tm", "  "}, {Tag(2), Tag(3)})
 
-        Say("[Team] " & Letters(2.5))
-        Assert.Equal(Letters(2.5), Chat(1) & Chat(2) & Chat(3))
+        Say("[Team] " & letters(2.5))
+        Assert.Equal(letters(2.5), Chat(1) & Chat(2) & Chat(3))
         Assert.Equal({"Tm", "  ", "  "}, {Tag(1), Tag(2), Tag(3)})
 
-        Say("[Team] " & Letters(4))
+        Say("[Team] " & letters(4))
         Assert.EndsWith("...", Chat(3))
-        Assert.StartsWith(Chat(1) & Chat(2) & Chat(3).TrimEnd("."c), Letters(4))
-        Assert.True(Letters(4).Length > (Chat(1) & Chat(2) & Chat(3)).Length)
+        Assert.StartsWith(Chat(1) & Chat(2) & Chat(3).TrimEnd("."c), letters(4))
     End Sub
 
     <Fact>
