@@ -70,8 +70,9 @@ Namespace CityOfHeroes.Scanner
                     If line.StartsWith("[") Then
                         chat.Add(line)
                     ElseIf line.Contains("=") Then
-                        Dim field = GetType(HeroData).GetField(line.Substring(0, line.IndexOf("="c)).Trim())
-                        If field IsNot Nothing Then field.SetValue(state, Convert.ChangeType(line.Substring(line.IndexOf("="c) + 1).Trim(), field.FieldType, CultureInfo.InvariantCulture))
+                        Dim equals As Integer = line.IndexOf("="c)
+                        Dim field = GetType(HeroData).GetField(line.Substring(0, equals).Trim())
+                        If field IsNot Nothing Then field.SetValue(state, Convert.ChangeType(line.Substring(equals + 1).Trim(), field.FieldType, CultureInfo.InvariantCulture))
                     End If
                 Next
             Catch ex As Exception

@@ -154,7 +154,7 @@ Public Class JobTests
         dialog.btnOK.PerformClick()
         Assert.True(dialog.IsDisposed)
         Assert.True(G1Enable)
-        Invoke("scanner_OnChatMessage", New CityOfHeroes.ChatMessage("[Hunters] Bob: hi"))
+        Say("[Hunters] Bob: hi")
         Assert.Equal("Hu", Tag(3))
         form.mnuGlobalSettings.PerformClick()
         dialog = Application.OpenForms.OfType(Of GlobalChatSetting).Single()

@@ -78,6 +78,11 @@ Public MustInherit Class LcdTest
         Return GetType(Form1).GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(form, args)
     End Function
 
+    ' Hands a chat line to Form1 as the scanner does.
+    Protected Sub Say(ByVal line As String)
+        Invoke("scanner_OnChatMessage", New CityOfHeroes.ChatMessage(line))
+    End Sub
+
     Protected Function Chat(ByVal slot As Integer) As String
         Return CType(Field("Chat"), String())(slot)
     End Function

@@ -1,15 +1,10 @@
 Imports System.Drawing
 Imports CoHLCD
-Imports CityOfHeroes
 Imports Xunit
 
 ' The rules that the chat and stats jobs rest on.
 Public Class RuleTests
     Inherits LcdTest
-
-    Private Sub Say(ByVal line As String)
-        Invoke("scanner_OnChatMessage", New ChatMessage(line))
-    End Sub
 
     <Fact>
     Public Sub ChatTags_MapToTheirShortTags()
