@@ -170,7 +170,9 @@ Public Class Form1
                 dispChatInfX2L = .GetValue("dispChatInfX2L", 1)
                 dispChatX2LDebt = .GetValue("dispChatX2LDebt", 1)
                 dispHPEndNumbers = .GetValue("dispHPEndNumbers", 0)
+                .Close()
             End With
+            regKey.Close()
             stringHeight = 8
             ' ReDim gives the upper bound, so Chat and ChatChannel each hold four slots, 0 to 3.
             ' Slot 3 is the newest line.
