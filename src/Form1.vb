@@ -154,8 +154,9 @@ Public Class Form1
     Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' Any failure here, including no write access to HKLM\SOFTWARE, skips everything after it,
-        ' so the LCD and the scanner may never start.
+        ' so the LCD and the scanner may never start. The error is shown and the application closes.
         Try
+            scanner = New CohScanner
             splashCounter = 0
             splashKiller.Enabled = 1
             regKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE", True)
@@ -200,11 +201,12 @@ Public Class Form1
             Dim priority As Long = LGLCD_PRIORITY_NORMAL
             LCD.DisplayBitmap(bmp.pixels(0), priority)
 
-            scanner = New CohScanner
             ChatMessage.Initialize()
             getScannerDefaults()
             scanner.Start()
         Catch ex As Exception
+            MsgBox(ex.Message)
+            Me.Close()
         End Try
     End Sub
 

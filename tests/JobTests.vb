@@ -37,6 +37,19 @@ Public Class JobTests
         Assert.Equal(255, CInt(pixelWhite))
         Assert.Equal("Hunters", form.scanner.Global1Channel)
         Assert.Equal("Hu", G1Short)
+        ' A value that can't be read is shown in a message box, and the program closes.
+        form.Close()
+        Microsoft.Win32.Registry.LocalMachine.CreateSubKey("SOFTWARE\CoHLCD").SetValue("LineOneType", "chat")
+        Dim shown As New List(Of Form)
+        Dim dismiss As New Timer With {.Interval = 100, .Enabled = True}
+        AddHandler dismiss.Tick, Sub()
+                                     shown.AddRange(Application.OpenForms.Cast(Of Form).Where(Function(f) f.Text = "CoHLCD").ToList())
+                                     shown.ForEach(Sub(f) f.Close())
+                                 End Sub
+        Start()
+        dismiss.Dispose()
+        Assert.NotEmpty(shown)
+        Assert.True(form.IsDisposed)
     End Sub
 
     <Fact>
