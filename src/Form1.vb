@@ -351,7 +351,12 @@ Public Class Form1
             ' is closed.
             eventLooper.Enabled = 0
             splashKiller.Enabled = 0
-            SaveSettings()
+            ' A failed save is shown, and the application still closes.
+            Try
+                SaveSettings()
+            Catch ex As Exception
+                MsgBox(ex.Message)
+            End Try
             NotifyIcon1.Visible = 0
             LCD.Close()
             Me.Close()
