@@ -584,19 +584,19 @@ Public Class Form1
                 Next
             ElseIf displayStyle = 3 Then
                 gfxChat.FillRectangle(Brushes.Black, 0, 10, LGLCD_BMP_WIDTH, 9)
-                thisLevel = scanner.Hero.RealSecurityLevel.ToString
+                thisLevel = scanner.Hero.RealSecurityLevel
                 thisLevel32 = scanner.Hero.RealSecurityLevel
                 nextLevel = thisLevel + 1
                 ' At the level cap, the next-level lookup repeats the same level.
                 If nextLevel > 50 Then nextLevel = 50
-                nextLevel32 = Convert.ToUInt32(nextLevel.ToString)
+                nextLevel32 = nextLevel
                 currentXP = scanner.Hero.Experience
                 xpThisLevel = ExperienceTable.GetExpNeededForLevel(thisLevel32)
                 xpNextLevel = ExperienceTable.GetExpNeededForLevel(nextLevel32)
                 gfxChat.DrawString("Inf: " & scanner.Hero.Influence.ToString("N0"), MyFont, Brushes.White, 1, 10)
                 ' The remaining experience is the next-level total minus current experience. For
                 ' example, 3,000 − 2,350 is shown as "650".
-                displayX2L = (CInt(xpNextLevel.ToString) - CInt(currentXP.ToString)).ToString("N0")
+                displayX2L = (CInt(xpNextLevel) - CInt(currentXP)).ToString("N0")
                 gfxChat.DrawString("X2L: " & displayX2L & " xp", MyFont, Brushes.White, 81, 10)
                 For counter = 1 To 3
                     gfxChat.DrawString(ChatChannel(counter), MyFont, Brushes.Black, 0, (((counter + 1) * stringHeight) + 3))
@@ -604,15 +604,15 @@ Public Class Form1
                 Next
             ElseIf displayStyle = 4 Then
                 gfxChat.FillRectangle(Brushes.Black, 0, 10, LGLCD_BMP_WIDTH, 9)
-                thisLevel = scanner.Hero.RealSecurityLevel.ToString
+                thisLevel = scanner.Hero.RealSecurityLevel
                 thisLevel32 = scanner.Hero.RealSecurityLevel
                 nextLevel = thisLevel + 1
                 If nextLevel > 50 Then nextLevel = 50
-                nextLevel32 = Convert.ToUInt32(nextLevel.ToString)
+                nextLevel32 = nextLevel
                 currentXP = scanner.Hero.Experience
                 xpThisLevel = ExperienceTable.GetExpNeededForLevel(thisLevel32)
                 xpNextLevel = ExperienceTable.GetExpNeededForLevel(nextLevel32)
-                displayX2L = (CInt(xpNextLevel.ToString) - CInt(currentXP.ToString)).ToString("N0")
+                displayX2L = (CInt(xpNextLevel) - CInt(currentXP)).ToString("N0")
                 gfxChat.DrawString("X2L: " & displayX2L & " xp", MyFont, Brushes.White, 1, 10)
                 gfxChat.DrawString("Debt: " & scanner.Hero.Debt.ToString("N0") & " xp", MyFont, Brushes.White, 81, 10)
                 For counter = 1 To 3
@@ -650,15 +650,15 @@ Public Class Form1
                 End If
                 gfxChat.DrawString("Inf:", MyFont, Brushes.Black, 3, 20)
                 gfxChat.DrawString(scanner.Hero.Influence.ToString("N0"), MyFont, Brushes.Black, 30, 20)
-                thisLevel = scanner.Hero.RealSecurityLevel.ToString
+                thisLevel = scanner.Hero.RealSecurityLevel
                 thisLevel32 = scanner.Hero.RealSecurityLevel
                 nextLevel = thisLevel + 1
                 If nextLevel > 50 Then nextLevel = 50
-                nextLevel32 = Convert.ToUInt32(nextLevel.ToString)
+                nextLevel32 = nextLevel
                 currentXP = scanner.Hero.Experience
                 xpThisLevel = ExperienceTable.GetExpNeededForLevel(thisLevel32)
                 xpNextLevel = ExperienceTable.GetExpNeededForLevel(nextLevel32)
-                displayX2L = (CInt(xpNextLevel.ToString) - CInt(currentXP.ToString)).ToString("N0")
+                displayX2L = (CInt(xpNextLevel) - CInt(currentXP)).ToString("N0")
                 gfxChat.DrawString("X2L:", MyFont, Brushes.Black, 3, 28)
                 gfxChat.DrawString(displayX2L & " xp", MyFont, Brushes.Black, 30, 28)
                 gfxChat.DrawString("Debt:", MyFont, Brushes.Black, 3, 36)
@@ -969,7 +969,7 @@ Public Class Form1
             ' Mode 2 draws the game panel, and the ding image when ding display is on. Mode 3
             ' shows the confirm screen, and any other case shows the splash.
             If currentDisplay = 2 Then
-                thisLevel = scanner.Hero.RealSecurityLevel.ToString
+                thisLevel = scanner.Hero.RealSecurityLevel
                 ' A ding is shown only when the level rises by exactly one since the last reading.
                 ' lastLevel > 0 skips the first reading after startup. A jump of two or more
                 ' levels just updates lastLevel.
