@@ -193,13 +193,11 @@ Public Class Form1
 
             dingCounter = 0
             lastButton = 0
-            Dim displayText As String = "CoHLCD v1.7 by Jordan Sample"
-            LCD.Open(displayText, True)
+            LCD.Open("CoHLCD v1.7 by Jordan Sample", True)
             bmp.hdr.Format = LGLCD_BMP_FORMAT_160x43x1
             ReDim bmp.pixels(LGLCD_SIZE)
             sendSplashToLCD()
-            Dim priority As Long = LGLCD_PRIORITY_NORMAL
-            LCD.DisplayBitmap(bmp.pixels(0), priority)
+            LCD.DisplayBitmap(bmp.pixels(0), LGLCD_PRIORITY_NORMAL)
 
             ChatMessage.Initialize()
             getScannerDefaults()
@@ -463,7 +461,6 @@ Public Class Form1
     ''' before the first call. sendConfirmToLCD and sendWaitToLCD rely on the same thing.
     ''' </summary>
     Function sendSplashToLCD()
-        Dim priority As Long = LGLCD_PRIORITY_NORMAL
         Try
             bmp.hdr.Format = LGLCD_BMP_FORMAT_160x43x1
             Dim pixelCheck As Color
@@ -484,7 +481,7 @@ Public Class Form1
                     End If
                 Next
             Next
-            LCD.DisplayBitmap(bmp.pixels(0), priority)
+            LCD.DisplayBitmap(bmp.pixels(0), LGLCD_PRIORITY_NORMAL)
         Catch ex As Exception
         End Try
         Return 1
@@ -492,7 +489,6 @@ Public Class Form1
 
     Function sendDingToLCD()
         ReDim bmp.pixels(LGLCD_SIZE)
-        Dim priority As Long = LGLCD_PRIORITY_NORMAL
         Try
             bmp.hdr.Format = LGLCD_BMP_FORMAT_160x43x1
             Dim pixelCheck As Color
@@ -509,7 +505,7 @@ Public Class Form1
                     End If
                 Next
             Next
-            LCD.DisplayBitmap(bmp.pixels(0), priority)
+            LCD.DisplayBitmap(bmp.pixels(0), LGLCD_PRIORITY_NORMAL)
         Catch ex As Exception
         End Try
         Return 1
@@ -674,7 +670,6 @@ Public Class Form1
         ' The pixel buffer is reallocated on every frame before the chat bitmap is converted into
         ' it.
         ReDim bmp.pixels(LGLCD_SIZE)
-        Dim priority As Long = LGLCD_PRIORITY_NORMAL
         Try
             bmp.hdr.Format = LGLCD_BMP_FORMAT_160x43x1
             Dim pixelCheck As Color
@@ -691,14 +686,13 @@ Public Class Form1
                     End If
                 Next
             Next
-            LCD.DisplayBitmap(bmp.pixels(0), priority)
+            LCD.DisplayBitmap(bmp.pixels(0), LGLCD_PRIORITY_NORMAL)
         Catch ex As Exception
         End Try
         Return 1
     End Function
 
     Function sendConfirmToLCD()
-        Dim priority As Long = LGLCD_PRIORITY_NORMAL
         Try
             bmp.hdr.Format = LGLCD_BMP_FORMAT_160x43x1
             Dim pixelCheck As Color
@@ -715,14 +709,13 @@ Public Class Form1
                     End If
                 Next
             Next
-            LCD.DisplayBitmap(bmp.pixels(0), priority)
+            LCD.DisplayBitmap(bmp.pixels(0), LGLCD_PRIORITY_NORMAL)
         Catch ex As Exception
         End Try
         Return 1
     End Function
 
     Function sendWaitToLCD()
-        Dim priority As Long = LGLCD_PRIORITY_NORMAL
         Try
             bmp.hdr.Format = LGLCD_BMP_FORMAT_160x43x1
             Dim pixelCheck As Color
@@ -739,7 +732,7 @@ Public Class Form1
                     End If
                 Next
             Next
-            LCD.DisplayBitmap(bmp.pixels(0), priority)
+            LCD.DisplayBitmap(bmp.pixels(0), LGLCD_PRIORITY_NORMAL)
         Catch ex As Exception
         End Try
         Return 1
