@@ -6,13 +6,13 @@ Imports CityOfHeroes.Scanner
 
 Public Class Form1
 
-    Public Const LGLCD_BMP_FORMAT_160x43x1 As Integer = 1  ' Monochome bitmap format
+    Public Const LGLCD_BMP_FORMAT_160x43x1 As Integer = 1  ' Monochrome bitmap format
     Public Const LGLCD_BMP_WIDTH As Integer = 160
     Public Const LGLCD_BMP_HEIGHT As Integer = 43
     ''' <summary>
     ''' 160 × 43 = 6880 pixels, with one byte per pixel.
     ''' </summary>
-    Public Const LGLCD_SIZE As Integer = 6880
+    Public Const LGLCD_SIZE As Integer = LGLCD_BMP_WIDTH * LGLCD_BMP_HEIGHT
 
     Public WithEvents scanner As CohScanner
 
@@ -467,8 +467,8 @@ Public Class Form1
             Dim widthCtr As Integer
             Dim heightCtr As Integer
 
-            For widthCtr = 0 To 159
-                For heightCtr = 0 To 42
+            For widthCtr = 0 To LGLCD_BMP_WIDTH - 1
+                For heightCtr = 0 To LGLCD_BMP_HEIGHT - 1
                     pixelCheck = bmpSplash.GetPixel(widthCtr, heightCtr)
                     ' Only the blue channel is tested. This assumes black-and-white source images,
                     ' where any channel above 128 counts as white.
@@ -495,8 +495,8 @@ Public Class Form1
             Dim widthCtr As Integer
             Dim heightCtr As Integer
 
-            For widthCtr = 0 To 159
-                For heightCtr = 0 To 42
+            For widthCtr = 0 To LGLCD_BMP_WIDTH - 1
+                For heightCtr = 0 To LGLCD_BMP_HEIGHT - 1
                     pixelCheck = bmpDing.GetPixel(widthCtr, heightCtr)
                     If pixelCheck.B > 128 Then
                         bmp.pixels(widthCtr + (heightCtr * LGLCD_BMP_WIDTH)) = pixelWhite
@@ -571,7 +571,7 @@ Public Class Form1
                     ' Subtracting the measured width right-aligns the number. HP ends near x = 81
                     ' and End near the screen edge.
                     gfxChat.DrawString(currentHP.ToString("N0") & "/" & fullHP.ToString("N0"), MyFont, Brushes.White, 80 - hpSize.Width + 1, 11)
-                    gfxChat.DrawString(currentEnd.ToString("N0") & "/" & fullEnd.ToString("N0"), MyFont, Brushes.White, 160 - endSize.Width + 1, 11)
+                    gfxChat.DrawString(currentEnd.ToString("N0") & "/" & fullEnd.ToString("N0"), MyFont, Brushes.White, LGLCD_BMP_WIDTH - endSize.Width + 1, 11)
                     gfxChat.FillRectangle(Brushes.White, 2, 9, 156, 1)
                 End If
                 For counter = 1 To 3
@@ -641,7 +641,7 @@ Public Class Form1
                     hpSize = gfxChat.MeasureString(currentHP.ToString("N0") & "/" & fullHP.ToString("N0"), MyFont)
                     endSize = gfxChat.MeasureString(currentEnd.ToString("N0") & "/" & fullEnd.ToString("N0"), MyFont)
                     gfxChat.DrawString(currentHP.ToString("N0") & "/" & fullHP.ToString("N0"), MyFont, Brushes.White, 80 - hpSize.Width + 1, 11)
-                    gfxChat.DrawString(currentEnd.ToString("N0") & "/" & fullEnd.ToString("N0"), MyFont, Brushes.White, 160 - endSize.Width + 1, 11)
+                    gfxChat.DrawString(currentEnd.ToString("N0") & "/" & fullEnd.ToString("N0"), MyFont, Brushes.White, LGLCD_BMP_WIDTH - endSize.Width + 1, 11)
                     gfxChat.FillRectangle(Brushes.White, 2, 9, 156, 1)
                 End If
                 gfxChat.DrawString("Inf:", MyFont, Brushes.Black, 3, 20)
@@ -676,8 +676,8 @@ Public Class Form1
             Dim widthCtr As Integer
             Dim heightCtr As Integer
 
-            For widthCtr = 0 To 159
-                For heightCtr = 0 To 42
+            For widthCtr = 0 To LGLCD_BMP_WIDTH - 1
+                For heightCtr = 0 To LGLCD_BMP_HEIGHT - 1
                     pixelCheck = bmpChat.GetPixel(widthCtr, heightCtr)
                     If pixelCheck.B > 128 Then
                         bmp.pixels(widthCtr + (heightCtr * LGLCD_BMP_WIDTH)) = pixelWhite
@@ -699,8 +699,8 @@ Public Class Form1
             Dim widthCtr As Integer
             Dim heightCtr As Integer
 
-            For widthCtr = 0 To 159
-                For heightCtr = 0 To 42
+            For widthCtr = 0 To LGLCD_BMP_WIDTH - 1
+                For heightCtr = 0 To LGLCD_BMP_HEIGHT - 1
                     pixelCheck = bmpConfirm.GetPixel(widthCtr, heightCtr)
                     If pixelCheck.B > 128 Then
                         bmp.pixels(widthCtr + (heightCtr * LGLCD_BMP_WIDTH)) = pixelWhite
@@ -722,8 +722,8 @@ Public Class Form1
             Dim widthCtr As Integer
             Dim heightCtr As Integer
 
-            For widthCtr = 0 To 159
-                For heightCtr = 0 To 42
+            For widthCtr = 0 To LGLCD_BMP_WIDTH - 1
+                For heightCtr = 0 To LGLCD_BMP_HEIGHT - 1
                     pixelCheck = bmpWait.GetPixel(widthCtr, heightCtr)
                     If pixelCheck.B > 128 Then
                         bmp.pixels(widthCtr + (heightCtr * LGLCD_BMP_WIDTH)) = pixelWhite
