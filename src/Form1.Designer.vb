@@ -40,7 +40,7 @@ Partial Class Form1
         Me.mnuChatHPEnd = New System.Windows.Forms.ToolStripMenuItem
         Me.mnuChatInfX2L = New System.Windows.Forms.ToolStripMenuItem
         Me.mnuChatX2LDebt = New System.Windows.Forms.ToolStripMenuItem
-        Me.ToolStripMenuItem2 = New System.Windows.Forms.ToolStripSeparator
+        Me.mnuDiv3 = New System.Windows.Forms.ToolStripSeparator
         Me.mnuHPEndNumbers = New System.Windows.Forms.ToolStripMenuItem
         Me.mnuDing = New System.Windows.Forms.ToolStripMenuItem
         Me.mnuGlobalSettings = New System.Windows.Forms.ToolStripMenuItem
@@ -168,7 +168,7 @@ Partial Class Form1
         '
         'mnuDisplays
         '
-        Me.mnuDisplays.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuChatHPEnd, Me.mnuChatInfX2L, Me.mnuChatX2LDebt, Me.ToolStripMenuItem2, Me.mnuHPEndNumbers, Me.mnuDing})
+        Me.mnuDisplays.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuChatHPEnd, Me.mnuChatInfX2L, Me.mnuChatX2LDebt, Me.mnuDiv3, Me.mnuHPEndNumbers, Me.mnuDing})
         Me.mnuDisplays.Name = "mnuDisplays"
         Me.mnuDisplays.Size = New System.Drawing.Size(182, 22)
         Me.mnuDisplays.Text = "Display Settings"
@@ -191,10 +191,10 @@ Partial Class Form1
         Me.mnuChatX2LDebt.Size = New System.Drawing.Size(216, 22)
         Me.mnuChatX2LDebt.Text = "Enable Chat && &X2L/Debt"
         '
-        'ToolStripMenuItem2
+        'mnuDiv3
         '
-        Me.ToolStripMenuItem2.Name = "ToolStripMenuItem2"
-        Me.ToolStripMenuItem2.Size = New System.Drawing.Size(213, 6)
+        Me.mnuDiv3.Name = "mnuDiv3"
+        Me.mnuDiv3.Size = New System.Drawing.Size(213, 6)
         '
         'mnuHPEndNumbers
         '
@@ -281,7 +281,7 @@ Partial Class Form1
     Friend WithEvents mnuChatHPEnd As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuChatInfX2L As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuChatX2LDebt As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuDiv3 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents mnuHPEndNumbers As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuDing As System.Windows.Forms.ToolStripMenuItem
 
